@@ -1,0 +1,1 @@
+<%@ Application Inherits="examquestions.Global_asax" %>
