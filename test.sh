@@ -7,6 +7,6 @@ cd "$(dirname "$0")"
 mkdir -p .run
 setsid ./start.sh > .run/site.log 2>&1 &
 site=$!
-trap 'kill -- -$site' EXIT
+trap 'kill -- -$site 2>/dev/null' EXIT
 for i in $(seq 120); do curl -sf -o /dev/null http://127.0.0.1:8080/Login.aspx && break; sleep 1; done
 dotnet test tests -nologo

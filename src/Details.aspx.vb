@@ -209,6 +209,7 @@ Public Class Details
         cmd_rate.ExecuteNonQuery()
 
         Label1.Text = "Thank you for adding your rating"
+        Label1.Visible = True
 
     End Sub
 

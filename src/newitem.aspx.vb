@@ -17,7 +17,8 @@ Public Class NewItem
     End Sub
 
     Protected Sub Button1_Click(sender As Object, e As EventArgs) Handles btn_new_question.Click
-
+        ' RangeValidator1 refuses the marks; the click still arrives, so nothing is saved then.
+        If Not Page.IsValid Then Return
 
         Dim fic As Guid = New Guid
         fic = Guid.NewGuid

@@ -1,3 +1,5 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' One visitor of the running site (start.sh; SITE_URL, default http://127.0.0.1:8080/): keeps its
 ''' cookies, follows redirects, and posts a page's form back as a browser would.
@@ -49,6 +51,23 @@ Public Class Browser
             End If
         Next
         Return Send(New HttpRequestMessage(HttpMethod.Post, Url) With {.Content = form})
+    End Function
+
+    ''' <summary>Posts a question through newitem.aspx (as a teacher) and returns its questionID.</summary>
+    Public Function PostQuestion(text As String, Optional attachment As IO.FileInfo = Nothing) As String
+        [Get]("newitem.aspx")
+        Dim fields As New List(Of Object) From {"tb_questionText", text, "tb_answer", "Answer to " & text, "tb_pointValue", "5",
+            "tb_examBoard", "2", "tb_examType", "1", "tb_subject", "3", "btn_new_question", "Post question"}
+        If attachment IsNot Nothing Then fields.AddRange({"f_attachment", attachment})
+        Post(fields.ToArray())
+        Assert.EndsWith("/Confirmation.aspx", Url.AbsolutePath)
+        [Get]("myQuestions.aspx")
+        Return Regex.Match(Html, "questionID=(\d+)"">" & Regex.Escape(text) & "<").Groups(1).Value
+    End Function
+
+    ''' <summary>The questionIDs that a page links to with Details.aspx, in order.</summary>
+    Public Shared Function Ids(html As String) As List(Of String)
+        Return Regex.Matches(html, "Details\.aspx\?questionID=(\d+)""").Select(Function(m) m.Groups(1).Value).ToList()
     End Function
 
     Private Function Send(request As HttpRequestMessage) As String
