@@ -40,7 +40,7 @@
     </p>
     <h2>Tags</h2>
     <asp:SqlDataSource ID="SqlDataSource6" runat="server" ConnectionString="<%$ ConnectionStrings:ExamQuestionsConnectionString %>" ProviderName="<%$ ConnectionStrings:ExamQuestionsConnectionString.ProviderName %>" SelectCommand="SELECT tagID, tagBody FROM tag" />
-    <asp:CheckBoxList ID="cb_tags" runat="server" DataSourceID="SqlDataSource6" DataTextField="tagBody" DataValueField="tagID" RepeatDirection="Horizontal" />
+    <asp:CheckBoxList ID="cb_tags" runat="server" DataSourceID="SqlDataSource6" DataTextField="tagBody" DataValueField="tagID" RepeatDirection="Horizontal" RepeatLayout="Flow" />
     New tags, separated by commas: <asp:TextBox ID="tb_addNewTags" runat="server" />
     <asp:SqlDataSource ID="SqlDataSource3" runat="server" ConnectionString="<%$ ConnectionStrings:ExamQuestionsConnectionString %>" ProviderName="<%$ ConnectionStrings:ExamQuestionsConnectionString.ProviderName %>"
         SelectCommand="SELECT tag.tagBody FROM tag INNER JOIN questionTagJoin ON questionTagJoin.tagID = tag.tagID WHERE questionTagJoin.questionID = ?">

@@ -162,15 +162,15 @@ Public Class ConfigRoleProvider
     End Function
 
     Public Overrides Function GetAllRoles() As String()
-        Return members.AllKeys
+        Throw New NotSupportedException()
     End Function
 
     Public Overrides Function RoleExists(roleName As String) As Boolean
-        Return members(roleName) IsNot Nothing
+        Throw New NotSupportedException()
     End Function
 
     Public Overrides Function FindUsersInRole(roleName As String, usernameToMatch As String) As String()
-        Return GetUsersInRole(roleName).Where(Function(u) u.Contains(usernameToMatch)).ToArray()
+        Throw New NotSupportedException()
     End Function
 
     Public Overrides Sub AddUsersToRoles(usernames() As String, roleNames() As String)
