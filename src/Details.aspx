@@ -3,7 +3,7 @@
     <asp:GridView ID="GridView1" runat="server" DataSourceID="SqlDataSource1" AutoGenerateColumns="False">
         <Columns>
             <asp:TemplateField HeaderText="Question">
-                <ItemTemplate><%# Eval("questionText") %> <a href='<%# Eval("attachment") %>'>Attachment</a></ItemTemplate>
+                <ItemTemplate><%# Eval("questionText") %> <asp:HyperLink runat="server" NavigateUrl='<%# Eval("attachment") %>' Text="Attachment" Visible='<%# Eval("attachment").ToString().Length > 0 %>' /></ItemTemplate>
             </asp:TemplateField>
             <asp:BoundField DataField="answer" HeaderText="Answer" HtmlEncode="False" />
         </Columns>

@@ -45,6 +45,7 @@ Public Class Details
             ' postbacks redraw it from view state.
             GridView2.DataSource = reader
             GridView2.DataBind()
+            reader.Close()
 
             'add question to 'questionsviewed' for user 
             Dim sql_viewed As String = "INSERT INTO questionsViewed (author, questionID) VALUES (@f1,@f2)"
@@ -55,6 +56,7 @@ Public Class Details
             cmd_viewed.Parameters.AddWithValue("@f1", User.Identity.Name)
             cmd_viewed.Parameters.AddWithValue("@f2", Request.Params.Item("questionID"))
             cmd_viewed.ExecuteNonQuery()
+            conn_comments.Close()
 
         End If
 
@@ -76,6 +78,7 @@ Public Class Details
                 btn_like.Visible = True
                 lbl_like.Visible = False
             End If
+            conn_like.Close()
         End If
 
         If Not IsPostBack Then
@@ -101,6 +104,7 @@ Public Class Details
                 lbl_rate.Visible = True
                 Label1.Visible = False
             End If
+            conn_rate.Close()
         End If
 
     End Sub
@@ -126,6 +130,7 @@ Public Class Details
         Dim reader As OleDbDataReader = cmd_comments.ExecuteReader
         GridView2.DataSource = reader
         GridView2.DataBind()
+        conn.Close()
 
         ' erase comment + title text 
         tb_commentBody.Text = ""
@@ -175,6 +180,7 @@ Public Class Details
                 reader = cmd_getId.ExecuteReader
                 reader.Read()
                 Dim tagId As Object = reader.GetValue(0)
+                reader.Close()
 
                 'insert into joinTable
                 Dim cmd_join As OleDbCommand = New OleDbCommand(sql, conn)
@@ -185,6 +191,7 @@ Public Class Details
 
             End If
         Next
+        conn.Close()
 
     End Sub
 
@@ -207,6 +214,7 @@ Public Class Details
         cmd_rate.Parameters.AddWithValue("@f2", Rating1.CurrentRating)
         cmd_rate.Parameters.AddWithValue("@f3", User.Identity.Name)
         cmd_rate.ExecuteNonQuery()
+        conn_addRate.Close()
 
         Label1.Text = "Thank you for adding your rating"
         Label1.Visible = True
@@ -223,6 +231,7 @@ Public Class Details
         cmd_like.Parameters.AddWithValue("@f1", Request.Params.Item("questionID"))
         cmd_like.Parameters.AddWithValue("@f2", User.Identity.Name)
         cmd_like.ExecuteNonQuery()
+        conn_addLike.Close()
 
         ' Hiding the button after the insert stops a second like from this page. On later visits
         ' the first-load check in Page_Load hides it.

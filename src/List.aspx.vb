@@ -143,6 +143,7 @@ Public Class List
         cmd.CommandType = CommandType.Text
         conn.Open()
         Dim dReader As OleDbDataReader = cmd.ExecuteReader()
+        conn.Close()
     End Sub
 
 

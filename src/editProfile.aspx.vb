@@ -46,6 +46,7 @@ Partial Class editProfile
                     tb_website.Text = sdr.Item("websiteURL")
                 End If
             End If
+            SqlConnection.Close()
         End If
     End Sub
     ''' <summary>
@@ -91,11 +92,13 @@ Partial Class editProfile
         ' inserted.
         SqlCommand.Parameters.AddWithValue("@f8", User.Identity.Name)
         SqlConnection.Open()
-        SqlCommand.ExecuteNonQuery()
-
-        SqlCommand.Dispose()
-        SqlConnection.Close()
-        SqlConnection.Dispose()
-        Response.Redirect("profile.aspx?author=" & User.Identity.Name)
+        Try
+            SqlCommand.ExecuteNonQuery()
+        Finally
+            SqlCommand.Dispose()
+            SqlConnection.Close()
+            SqlConnection.Dispose()
+        End Try
+        Response.Redirect("profile.aspx?author=" & Server.UrlEncode(User.Identity.Name))
     End Sub
 End Class

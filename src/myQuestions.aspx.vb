@@ -5,13 +5,13 @@ Public Class myQuestions
         ' A missing or empty author sends the caller to their own list; the redirect ends this
         ' request.
         If (Request.Params("author") = "") Then
-            Response.Redirect("myQuestions.aspx?author=" & User.Identity.Name)
+            Response.Redirect("myQuestions.aspx?author=" & Server.UrlEncode(User.Identity.Name))
         End If
         ' Superusers skip these checks, so they may view any author and column 6 keeps its default
         ' visibility.
         If (Not User.IsInRole("superuser")) Then
             If (Request.Params("author") <> User.Identity.Name) Then
-                Response.Redirect("myQuestions.aspx?author=" & User.Identity.Name)
+                Response.Redirect("myQuestions.aspx?author=" & Server.UrlEncode(User.Identity.Name))
             End If
             If (Request.Params("author") = User.Identity.Name) Then
                 ' Index 6 is the seventh column, counted from zero.

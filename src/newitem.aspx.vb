@@ -40,13 +40,14 @@ Public Class NewItem
         mCmd.Parameters.AddWithValue("@f1", tb_questionText.Text)
         mCmd.Parameters.AddWithValue("@f2", tb_pointValue.Text)
         mCmd.Parameters.AddWithValue("@f3", tb_answer.Text)
-        mCmd.Parameters.AddWithValue("@f4", "pictures/" & nom)
+        mCmd.Parameters.AddWithValue("@f4", If(f_attachment.HasFile, "pictures/" & nom, ""))
         mCmd.Parameters.AddWithValue("@f5", tb_examBoard.Text)
         mCmd.Parameters.AddWithValue("@f6", tb_examType.Text)
         mCmd.Parameters.AddWithValue("@f7", tb_subject.Text)
         mCmd.Parameters.AddWithValue("@f8", User.Identity.Name)
         cnx.Open()
         mCmd.ExecuteNonQuery()
+        cnx.Close()
 
 
         Response.Redirect("Confirmation.aspx")

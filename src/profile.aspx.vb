@@ -4,13 +4,13 @@ Public Class profile
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Request.Params("author") = "" Then
 
-            Response.Redirect("profile.aspx?author=" & User.Identity.Name)
+            Response.Redirect("profile.aspx?author=" & Server.UrlEncode(User.Identity.Name))
 
         End If
 
         If Request.Params("author") <> User.Identity.Name Then
 
-            Response.Redirect("profile.aspx?author=" & User.Identity.Name)
+            Response.Redirect("profile.aspx?author=" & Server.UrlEncode(User.Identity.Name))
 
         End If
 

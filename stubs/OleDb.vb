@@ -12,6 +12,8 @@ Namespace Global.System.Data.OleDb
         Inherits DbConnection
 
         Friend ReadOnly Inner As New SqliteConnection()
+        ' The last reader opened here: while it is open the connection serves it alone, as OLE DB's does.
+        Friend Reader As OleDbDataReader
 
         Public Sub New()
         End Sub
@@ -54,8 +56,8 @@ Namespace Global.System.Data.OleDb
         End Property
 
         ''' <summary>
-        ''' The pages leave connections open; a busy timeout lets a writer wait for another
-        ''' connection's write to end instead of failing at once.
+        ''' A busy timeout lets a writer wait for another connection's write to end instead of
+        ''' failing at once.
         ''' </summary>
         Public Overrides Sub Open()
             Inner.Open()
@@ -138,6 +140,9 @@ Namespace Global.System.Data.OleDb
         ''' parameter in the order they were added, and SELECT TOP n becomes LIMIT n.
         ''' </summary>
         Private Function Prepared() As SqliteCommand
+            If conn.Reader IsNot Nothing AndAlso Not conn.Reader.IsClosed Then
+                Throw New InvalidOperationException("The connection is busy with an open DataReader; close the reader first.")
+            End If
             Dim index As Integer = 0
             Dim sql As String = Regex.Replace(CommandText, "@\w+|\?", Function(m As Match)
                                                                           index += 1
@@ -157,8 +162,7 @@ Namespace Global.System.Data.OleDb
         End Function
 
         ''' <summary>
-        ''' Reads the whole result at once, so that no reader the pages leave open keeps the
-        ''' database busy.
+        ''' Reads the whole result at once, so that no reader left open keeps the database file busy.
         ''' </summary>
         Protected Overrides Function ExecuteDbDataReader(behavior As CommandBehavior) As DbDataReader
             Dim table As New DataTable()
@@ -172,7 +176,8 @@ Namespace Global.System.Data.OleDb
                     table.Rows.Add(values)
                 End While
             End Using
-            Return New OleDbDataReader(table)
+            conn.Reader = New OleDbDataReader(table)
+            Return conn.Reader
         End Function
 
         Public Overrides Function ExecuteNonQuery() As Integer

@@ -15,6 +15,7 @@ Public Class ProfileTests
         Assert.Contains("<td>Teacher</td>", teacher.Html)
         Assert.Contains("Questions posted: " & (questions + 1), teacher.Html)
         Assert.Contains("Comments written: " & (comments + 1), teacher.Html)
+        Assert.Contains("Questions posted: 0", New Browser("student+2").Get("profile.aspx"))
     End Sub
 
     <Fact>
@@ -50,6 +51,7 @@ Public Class ProfileTests
         student.Get("myQuestions.aspx?author=teacher")
         Assert.EndsWith("?author=student", student.Url.Query)
         Assert.Empty(Browser.Ids(student.Html))
+        Assert.Contains("action=""myQuestions.aspx?author=student%2b2""", New Browser("student+2").Get("myQuestions.aspx"))
         Assert.Contains(id, Browser.Ids(New Browser("superuser").Get("myQuestions.aspx?author=teacher")))
         Dim row = Browser.Ids(teacher.Html).IndexOf(id)
         teacher.Post("__EVENTTARGET", "ctl00$MainContent$GridView1", "__EVENTARGUMENT", "Delete$" & row)

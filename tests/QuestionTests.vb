@@ -13,7 +13,7 @@ Public Class QuestionTests
         Dim id = teacher.PostQuestion(text, file)
         teacher.Get("List.aspx")
         Assert.Contains(id, Browser.Ids(teacher.Post("btnExportAll", "Export all")))
-        Dim attachment = Regex.Match(teacher.Get("Details.aspx?questionID=" & id), "href='(pictures/[^']+\.jpg)'").Groups(1).Value
+        Dim attachment = Regex.Match(teacher.Get("Details.aspx?questionID=" & id), "href=""(pictures/[^""]+\.jpg)""").Groups(1).Value
         Assert.Equal(IO.File.ReadAllText(file.FullName), teacher.Get(attachment))
     End Sub
 
@@ -45,6 +45,7 @@ Public Class QuestionTests
         For Each shown In {text, "Subject: Chemistry", "Exam board: Edexcel", "Exam type: GCSE", "Marks: 5", "Author: teacher", "Answer to " & text}
             Assert.Contains(shown, teacher.Html)
         Next
+        Assert.DoesNotContain(">Attachment</a>", teacher.Html)
         Dim student As New Browser("student")
         student.Get("Details.aspx?questionID=" & id)
         Assert.Contains(text, student.Html)
