@@ -159,10 +159,9 @@ Public Class Details
 
         ' add new tags 
         Dim all = tb_addNewTags.Text
-        Dim sList As String = ","
         ' Example: "algebra, ,graphs" gives "algebra", " ", "graphs". The blank piece is skipped,
         ' and the others are stored as typed, surrounding spaces included.
-        Dim nTags() As String = all.Split(sList)
+        Dim nTags() As String = all.Split(","c)
         Dim reader As OleDbDataReader
         For Each tag As String In nTags
             If tag.Trim() <> "" Then

@@ -137,7 +137,6 @@ Public Class List
 
     Private Sub BindGrid()
         Dim sql As String = "SELECT * FROM question"
-        Dim dt As DataTable = New DataTable()
         Dim conn As OleDbConnection = New OleDbConnection(ConfigurationManager.ConnectionStrings("ExamQuestionsConnectionString").ConnectionString)
         Dim cmd As OleDbCommand = New OleDbCommand(sql, conn)
         cmd.CommandType = CommandType.Text

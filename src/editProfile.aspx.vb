@@ -4,8 +4,6 @@ Imports System.Configuration
 Partial Class editProfile
     Inherits System.Web.UI.Page
 
-    Private tb_email As Object
-
     ''' <summary>
     ''' On the first request only, fills the form from the signed-in user's profile row. Postbacks
     ''' skip this so typed values are not overwritten.

@@ -16,7 +16,7 @@ Public Class NewItem
 
     End Sub
 
-    Protected Sub Button1_Click(sender As Object, e As EventArgs) Handles btn_new_question.Click
+    Protected Sub btn_new_question_Click(sender As Object, e As EventArgs) Handles btn_new_question.Click
         ' RangeValidator1 refuses the marks; the click still arrives, so nothing is saved then.
         If Not Page.IsValid Then Return
 
